@@ -1,4 +1,8 @@
 Module Module1
+    Sub Main(args As String())
+        Console.WriteLine(text_combine(args(0), args(1)))
+    End Sub
+
     Function text_combine(path_to_read_file As String, path_to_append_file As String) As Boolean
         ' The target must already exist, though AppendAllText would otherwise create it.
         If IO.File.Exists(path_to_read_file) And IO.File.Exists(path_to_append_file) Then
